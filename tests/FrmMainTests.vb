@@ -22,7 +22,7 @@ Public Class FrmMainTests
         Assert.True(done())
     End Sub
 
-    ' Clicks the button and closes the message box it shows, returning the box's text.
+    ' Clicks the button and closes the message box it shows, returning its text (Mono's msgbox_text).
     Private Shared Function BoxAfter(ByVal button As Button) As String
         Dim text As String = Nothing
         Dim closer As New Timer With {.Interval = 200, .Enabled = True}
