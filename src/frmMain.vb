@@ -4,6 +4,8 @@ Option Explicit On
 
 Imports System.Data.SqlClient
 Imports System.IO
+Imports System.Security.Cryptography
+Imports System.Text
 Public Class frmMain
 
     Public Sub New()
@@ -104,7 +106,7 @@ Public Class frmMain
             pcPath = p1.Trim
             pcMap2drive = p2.Trim
             pcUN = p3.Trim
-            pcPW = p4.Trim
+            pcPW = Encoding.UTF8.GetString(ProtectedData.Unprotect(Convert.FromBase64String(p4.Trim), Nothing, DataProtectionScope.CurrentUser))
             pcAuto = p5.Trim
 
 
@@ -136,9 +138,10 @@ Public Class frmMain
                 pcAuto = CStr(0)
             End If
 
-            ' Field order must match readCFG, e.g. server\share,M,bob,pw,1. A comma inside any
-            ' value would shift the fields.
-            Dim daVal As String = pcPath & "," & pcMap2drive & "," & pcUN & "," & pcPW & "," & pcAuto
+            ' Field order must match readCFG, e.g. server\share,M,bob,<password>,1. The password is
+            ' sealed for this user and written as base64; a comma inside any other value would shift
+            ' the fields.
+            Dim daVal As String = pcPath & "," & pcMap2drive & "," & pcUN & "," & Convert.ToBase64String(ProtectedData.Protect(Encoding.UTF8.GetBytes(pcPW), Nothing, DataProtectionScope.CurrentUser)) & "," & pcAuto
 
             Dim cfgFile As New FileInfo(daCFGfile)
             Dim cfgWriter As StreamWriter

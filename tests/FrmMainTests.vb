@@ -40,6 +40,11 @@ Public Class FrmMainTests
         Return text
     End Function
 
+    ' A settings file's password field, as writeCFG seals it for this user.
+    Private Shared Function Sealed(ByVal password As String) As String
+        Return Convert.ToBase64String(Security.Cryptography.ProtectedData.Protect(Text.Encoding.UTF8.GetBytes(password), Nothing, Security.Cryptography.DataProtectionScope.CurrentUser))
+    End Function
+
     Private Shared Function Fields(ByVal f As frmMain) As String()
         Return {f.TextBox3.Text, f.ComboBox1.Text, f.TextBox1.Text, f.TextBox2.Text}
     End Function
@@ -53,7 +58,7 @@ Public Class FrmMainTests
 
     <Fact>
     Public Sub LoadFillsTheFieldsFromTheSettingsFile()
-        Using f As frmMain = Start("srv\data,O,bob,pw,0" & vbNewLine)
+        Using f As frmMain = Start("srv\data,O,bob," & Sealed("pw") & ",0" & vbNewLine)
             Assert.Equal({"srv\data", "O", "bob", "pw"}, Fields(f))
             Assert.False(f.CheckBox1.Checked)
             Assert.False(f.btnWait.Visible)
@@ -77,7 +82,9 @@ Public Class FrmMainTests
             f.TextBox2.Text = "pw"
             Assert.Equal("Settings saved", BoxAfter(f.Button2))
         End Using
-        Assert.Equal("srv\data,N,bob,pw,0", File.ReadAllText("ns7v3m1w.welsavex").Trim())
+        Dim saved As String() = File.ReadAllText("ns7v3m1w.welsavex").Trim().Split(","c)
+        Assert.Equal({"srv\data", "N", "bob", "0"}, {saved(0), saved(1), saved(2), saved(4)})
+        Assert.NotEqual("pw", saved(3))
         Using f As New frmMain()
             f.Show()
             Assert.Equal({"srv\data", "N", "bob", "pw"}, Fields(f))
@@ -113,7 +120,7 @@ Public Class FrmMainTests
 
     <Fact>
     Public Sub WaitStopsTheEndingInAutoMode()
-        Using f As frmMain = Start("srv\data,M,bob,pw,1")
+        Using f As frmMain = Start("srv\data,M,bob," & Sealed("pw") & ",1")
             Assert.True(f.CheckBox1.Checked)
             Assert.True(f.btnWait.Visible)
             Assert.False(f.Button2.Visible)
