@@ -152,6 +152,7 @@ Public Class frmMain
             cfgWriter.Close()
             MsgBox("Settings saved")
         Catch ex As Exception
+            MsgBox("Unable to save settings." & vbNewLine & vbNewLine & ex.Message)
 
         End Try
     End Sub
