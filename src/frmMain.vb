@@ -42,7 +42,8 @@ Public Class frmMain
             Dim p As String() = {"use " & pcMap2drive & ": " & QuoteArg("\\" & pcPath), " /USER:" & QuoteArg(pcUN), " " & QuoteArg(pcPW)}
             ' Process.Start does not wait for net.exe. The catch covers only a failed launch, so
             ' the mapping's outcome shows only through the status light.
-            Dim proc As Process = Process.Start(prg, String.Concat(p))
+            Using proc As Process = Process.Start(prg, String.Concat(p))
+            End Using
         Catch ex As Exception
             MsgBox("Unable to connect." & vbNewLine & vbNewLine & _
                 "Verify IP address and credentials.")
