@@ -95,13 +95,11 @@ Public Class frmMain
             strTextFromCFG = objReader.ReadToEnd()
             objReader.Close()
 
-            Dim daStr As String = strTextFromCFG
-
-            p1 = FieldInString(daStr, 1)
-            p2 = FieldInString(daStr, 2)
-            p3 = FieldInString(daStr, 3)
-            p4 = FieldInString(daStr, 4)
-            p5 = FieldInString(daStr, 5)
+            p1 = FieldInString(strTextFromCFG, 1)
+            p2 = FieldInString(strTextFromCFG, 2)
+            p3 = FieldInString(strTextFromCFG, 3)
+            p4 = FieldInString(strTextFromCFG, 4)
+            p5 = FieldInString(strTextFromCFG, 5)
 
             ' Trim also strips the line break that WriteLine added after the last field.
             pcPath = p1.Trim
