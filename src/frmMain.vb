@@ -132,9 +132,9 @@ Public Class frmMain
             pcPW = TextBox2.Text
 
             If CheckBox1.Checked = True Then
-                pcAuto = CStr(1)
+                pcAuto = "1"
             Else
-                pcAuto = CStr(0)
+                pcAuto = "0"
             End If
 
             ' Field order must match readCFG, e.g. server\share,M,bob,<password>,1. The password is
