@@ -39,10 +39,10 @@ Public Class frmMain
             pcPW = TextBox2.Text
             Dim prg As String = "net.exe"
             ' Builds one command line, for example use M: "\\server\share" /USER:"bob" "pw".
-            Dim p As String() = {"use " & pcMap2drive & ": " & QuoteArg("\\" & pcPath), " /USER:" & QuoteArg(pcUN), " " & QuoteArg(pcPW)}
+            Dim p As String = "use " & pcMap2drive & ": " & QuoteArg("\\" & pcPath) & " /USER:" & QuoteArg(pcUN) & " " & QuoteArg(pcPW)
             ' Process.Start does not wait for net.exe. The catch covers only a failed launch, so
             ' the mapping's outcome shows only through the status light.
-            Using proc As Process = Process.Start(prg, String.Concat(p))
+            Using proc As Process = Process.Start(prg, p)
             End Using
         Catch ex As Exception
             MsgBox("Unable to connect." & vbNewLine & vbNewLine & _
